@@ -24,8 +24,9 @@ Public Class PageTests
             End If
         Next
         For Each sel As Match In Regex.Matches(Html, "<select name=""(\w+)""")
-            Dim chosen = Regex.Match(Options(sel.Groups(1).Value), "<option selected=""selected"" value=""([^""]*)""")
-            If Not chosen.Success Then chosen = Regex.Match(Options(sel.Groups(1).Value), "<option value=""([^""]*)""")
+            Dim list = Options(sel.Groups(1).Value)
+            Dim chosen = Regex.Match(list, "<option selected=""selected"" value=""([^""]*)""")
+            If Not chosen.Success Then chosen = Regex.Match(list, "<option value=""([^""]*)""")
             If chosen.Success Then form(sel.Groups(1).Value) = chosen.Groups(1).Value
         Next
         For i As Integer = 0 To changes.Length - 1 Step 2

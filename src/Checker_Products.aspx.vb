@@ -207,10 +207,10 @@ Partial Class Report_Checker_Products
                             Table = ds.Tables("Show")
                             For i As Integer = 0 To Table.Rows.Count - 1
                                 strTable.Append("<tr>")
-                                strTable.Append("<td>&nbsp;" & Table.Rows(i)("ReceiptNumber") & "</td>")
+                                strTable.Append("<td>&nbsp;" & HttpUtility.HtmlEncode(Table.Rows(i)("ReceiptNumber")) & "</td>")
                                 strTable.Append("<td style=""text-align:center;"">&nbsp;" & Table.Rows(i)("TableID") & "</td>")
-                                strTable.Append("<td>&nbsp;" & Table.Rows(i)("ProductCode") & "</td>")
-                                strTable.Append("<td>&nbsp;" & Table.Rows(i)("ProductName") & "</td>")
+                                strTable.Append("<td>&nbsp;" & HttpUtility.HtmlEncode(Table.Rows(i)("ProductCode")) & "</td>")
+                                strTable.Append("<td>&nbsp;" & HttpUtility.HtmlEncode(Table.Rows(i)("ProductName")) & "</td>")
                                 strTable.Append("<td style=""text-align:center;"">" & Table.Rows(i)("All Qty") & "</td>")
                                 strTable.Append("<td style=""text-align:center;"">" & Table.Rows(i)("No") & "</td>")
                                 strTable.Append("<td style=""text-align:center;"">" & Table.Rows(i)("Qty") & "</td>")
@@ -229,7 +229,7 @@ Partial Class Report_Checker_Products
                         End If
                     End If
                 Catch ex As Exception
-                    LblErr.Text = errDesc
+                    LblErr.Text = ex.Message
                 End Try
             End If
 
@@ -239,7 +239,7 @@ Partial Class Report_Checker_Products
                 Session("ResultText2") = strTable.ToString()
             End If
         Catch ex As Exception
-            LblErr.Text = ex.ToString
+            LblErr.Text = ex.Message
         End Try
     End Sub
 

@@ -64,7 +64,7 @@ Public Class PageTests
         Assert.Contains(">Group B<", Options("DdlProductGroup"))
         Assert.DoesNotContain("Hidden group", Options("DdlProductGroup"))
         PostBack("__EVENTTARGET", "DdlProductDept", "DdlProductDept", "902")
-        Assert.Contains(">Product B<", Options("DdlProducts"))
+        Assert.Contains(">Product B &lt;1L&gt; &amp; ice<", Options("DdlProducts"))
         Assert.DoesNotContain("Product A", Options("DdlProducts"))
         Assert.DoesNotContain("Other shop product", Options("DdlProducts"))
         PostBack("__EVENTTARGET", "DdlProductGroup", "DdlProductGroup", "901")
@@ -86,6 +86,7 @@ Public Class PageTests
         Assert.Contains("<td style=""text-align:center;"">10:05:30</td><td style=""text-align:center;"">00:05:30</td>", Html)
         Assert.Contains(">14:00:00<", Html)
         Assert.Contains(">11:01:00<", Html)
+        Assert.Contains("<td>&nbsp;Product B &lt;1L&gt; &amp; ice</td>", Html)
         Assert.Contains("id=""btnExportToExcel""", Html)
         ShowTestLevel("CbBetweenTime", "on", "DdlStartHour", "9", "DdlEndHour", "12")
         Assert.Contains(">10:05:30<", Html)
@@ -101,5 +102,6 @@ Public Class PageTests
         Assert.Matches("attachment; filename=reportchecker_\d{14}\.xls", String.Join(";", response.Content.Headers.GetValues("Content-Disposition")))
         Assert.StartsWith("<table class=""blue"">", Html)
         Assert.Contains(">00:05:30<", Html)
+        Assert.Contains("<td>&nbsp;Product B &lt;1L&gt; &amp; ice</td>", Html)
     End Sub
 End Class

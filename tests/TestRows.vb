@@ -16,7 +16,7 @@ Public Class TestRows
                 " INSERT INTO productlevelaccess VALUES (901, 1), (902, 2);" & _
                 " INSERT INTO productgroup VALUES (901, 901, 'Group A'), (902, 901, 'Group B'), (903, 902, 'Hidden group');" & _
                 " INSERT INTO productdept VALUES (901, 901, 'Dept A'), (902, 902, 'Dept B'), (903, 903, 'Hidden dept');" & _
-                " INSERT INTO products VALUES (901, 'P-901', 'Product A', 1, 901), (902, 'P-902', 'Product B', 1, 902)," & _
+                " INSERT INTO products VALUES (901, 'P-901', 'Product A', 1, 901), (902, 'P-902', 'Product B <1L> & ice', 1, 902)," & _
                 " (903, 'P-903', 'Other shop product', 2, 902), (904, 'P-904', 'Hidden product', 1, 903);" & _
                 " INSERT INTO ordertransaction VALUES (900, 'T-900', 4), (901, 'T-901', 5);" & _
                 " INSERT INTO orderdetail VALUES (900, 900, 901, 3), (901, 901, 901, 2), (902, 901, 902, 1), (904, 901, 904, 1);" & _

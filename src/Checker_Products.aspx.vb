@@ -73,7 +73,7 @@ Partial Class Report_Checker_Products
 
             With ClsFunc
                 .AddDataTableIntoCbo(dtProductLevel, DDlProLevel, "ProductLevelName", "ProductLevelID", -1, False)
-                Add_ProductGup()
+                Add_ProductGroup()
                 Add_ProductDept()
                 Add_Products()
             End With
@@ -121,12 +121,12 @@ Partial Class Report_Checker_Products
         Next
     End Sub
 
-    Public Sub Add_ProductGup()
+    Public Sub Add_ProductGroup()
         Try
             DdlProductGroup.Items.Clear()
             If DDlProLevel.SelectedIndex > -1 Then
-                Dim dtProductGup As DataTable = ClsSql.SearchProductGroup(objDB, objCnn, DDlProLevel.SelectedValue)
-                ClsFunc.AddDataTableIntoCbo(dtProductGup, DdlProductGroup, "ProductGroupName", "ProductGroupID", -1, True)
+                Dim dtProductGroup As DataTable = ClsSql.SearchProductGroup(objDB, objCnn, DDlProLevel.SelectedValue)
+                ClsFunc.AddDataTableIntoCbo(dtProductGroup, DdlProductGroup, "ProductGroupName", "ProductGroupID", -1, True)
             End If
         Catch ex As Exception
             Response.Write(ex.Message)
@@ -137,8 +137,8 @@ Partial Class Report_Checker_Products
         Try
             DdlProductDept.Items.Clear()
             If DdlProductGroup.SelectedIndex > -1 Then
-                Dim dtProductDep As DataTable = ClsSql.SearchProductDept(objDB, objCnn, CInt(GlStaffID), DdlProductGroup.SelectedValue)
-                ClsFunc.AddDataTableIntoCbo(dtProductDep, DdlProductDept, "ProductDeptName", "ProductDeptID", 0, True)
+                Dim dtProductDept As DataTable = ClsSql.SearchProductDept(objDB, objCnn, CInt(GlStaffID), DdlProductGroup.SelectedValue)
+                ClsFunc.AddDataTableIntoCbo(dtProductDept, DdlProductDept, "ProductDeptName", "ProductDeptID", 0, True)
             End If
         Catch ex As Exception
             Response.Write(ex.Message)
@@ -161,7 +161,7 @@ Partial Class Report_Checker_Products
     Protected Sub BtnShowData_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnShowData.Click
         Dim ds As New DataSet
         Dim ChrTrans As New ClsChecker
-        Dim SearchDatat As New DataTable
+        Dim SearchData As New DataTable
         Dim errDesc As String = ""
         Dim Table As New DataTable
         Dim strTable As New StringBuilder
@@ -197,12 +197,12 @@ Partial Class Report_Checker_Products
             strTable.Append("<th>ProcessTime</th>")
             strTable.Append("</tr>")
 
-            If ((POSOrderProcessReport.OrderProcessReport.DisplayListOfOrderProcessByTransactionReport(objDB, objCnn, LblSession.Text, DDlProLevel.SelectedValue, SearchDay, CbBetweenTime.Checked, SearchStartBetweenTime, SearchEndBetweenTime, DdlProductGroup.SelectedValue, DdlProductDept.SelectedValue, DdlProducts.SelectedValue, SearchDatat, errDesc)) = False) Then
+            If ((POSOrderProcessReport.OrderProcessReport.DisplayListOfOrderProcessByTransactionReport(objDB, objCnn, LblSession.Text, DDlProLevel.SelectedValue, SearchDay, CbBetweenTime.Checked, SearchStartBetweenTime, SearchEndBetweenTime, DdlProductGroup.SelectedValue, DdlProductDept.SelectedValue, DdlProducts.SelectedValue, SearchData, errDesc)) = False) Then
                 LblErr.Text = errDesc
 
             Else
                 Try
-                    If ChrTrans.Prepare_header_checkerByProducts(errDesc, ds, SearchDatat) = True Then
+                    If ChrTrans.Prepare_header_checkerByProducts(errDesc, ds, SearchData) = True Then
                         If ds.Tables("Show").Rows.Count > 0 Then
                             Table = ds.Tables("Show")
                             For i As Integer = 0 To Table.Rows.Count - 1
@@ -245,7 +245,7 @@ Partial Class Report_Checker_Products
 
 
     Protected Sub DDlProLevel_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        Add_ProductGup()
+        Add_ProductGroup()
         Add_ProductDept()
         Add_Products()
     End Sub

@@ -5,7 +5,6 @@ Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports System.Text
 Imports POSMySQL.POSControl
-Imports System.Globalization
 Imports POSReportClass
 Imports POSOrderProcessReport
 
@@ -52,7 +51,6 @@ Partial Class Report_Checker_Products
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         objCnn = objDB.EstablishConnection()
-        Dim DTCul As CultureInfo = System.Globalization.CultureInfo.InstalledUICulture
 
         If Not IsPostBack Then
             LblSession.Text = "1"
@@ -148,8 +146,7 @@ Partial Class Report_Checker_Products
     Public Sub Add_Products()
         DdlProducts.Items.Clear()
         If DdlProductDept.SelectedIndex > -1 Then
-            Dim dtProducts As New DataTable
-            dtProducts = ClsSql.SearchProduct(objDB, objCnn, GlShopID, DdlProductGroup.SelectedValue, DdlProductDept.SelectedValue)
+            Dim dtProducts As DataTable = ClsSql.SearchProduct(objDB, objCnn, GlShopID, DdlProductGroup.SelectedValue, DdlProductDept.SelectedValue)
             ClsFunc.AddDataTableIntoCbo(dtProducts, DdlProducts, "ProductName", "ProductID", 0, True)
         End If
     End Sub
@@ -163,7 +160,7 @@ Partial Class Report_Checker_Products
         Dim ChrTrans As New ClsChecker
         Dim SearchData As New DataTable
         Dim errDesc As String = ""
-        Dim Table As New DataTable
+        Dim Table As DataTable
         Dim strTable As New StringBuilder
 
         LblErr.Text = "Test"
@@ -197,7 +194,7 @@ Partial Class Report_Checker_Products
             strTable.Append("<th>ProcessTime</th>")
             strTable.Append("</tr>")
 
-            If ((POSOrderProcessReport.OrderProcessReport.DisplayListOfOrderProcessByTransactionReport(objDB, objCnn, LblSession.Text, DDlProLevel.SelectedValue, SearchDay, CbBetweenTime.Checked, SearchStartBetweenTime, SearchEndBetweenTime, DdlProductGroup.SelectedValue, DdlProductDept.SelectedValue, DdlProducts.SelectedValue, SearchData, errDesc)) = False) Then
+            If POSOrderProcessReport.OrderProcessReport.DisplayListOfOrderProcessByTransactionReport(objDB, objCnn, LblSession.Text, DDlProLevel.SelectedValue, SearchDay, CbBetweenTime.Checked, SearchStartBetweenTime, SearchEndBetweenTime, DdlProductGroup.SelectedValue, DdlProductDept.SelectedValue, DdlProducts.SelectedValue, SearchData, errDesc) = False Then
                 LblErr.Text = errDesc
 
             Else
@@ -271,7 +268,7 @@ Partial Class Report_Checker_Products
         Response.ContentType = "application/vnd.ms-excel"
         Response.AppendHeader("Content-Disposition", "attachment; filename=reportchecker_" & Format(Now, "yyyyMMddHHmmss") & ".xls")
         Response.Charset = ""
-        Response.Write(ResultText.ToString())
+        Response.Write(ResultText)
         Response.End()
     End Sub
 
